@@ -1,0 +1,34 @@
+using System.Runtime.InteropServices;
+
+namespace valrotiaProBtr20
+{
+    /// <summary>
+    /// Receives the component's events and forwards them to the delegate a subscriber attached.
+    /// </summary>
+    [ClassInterface((short) 0)]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
+    public sealed class __clsProBtr20_SinkHelper : __clsProBtr20
+    {
+        public __clsProBtr20_OnErroEventHandler m_OnErroDelegate;
+        /// <summary>
+        /// Holds the connection cookie; zero means not yet connected.
+        /// </summary>
+        public int m_dwCookie;
+
+        public void OnErro(int a, string b)
+        {
+            // With no subscriber the event is dropped, with no error.
+            if (m_OnErroDelegate != null)
+            {
+                m_OnErroDelegate(a, b);
+                return;
+            }
+        }
+
+        internal __clsProBtr20_SinkHelper()
+        {
+            m_dwCookie = 0;
+            m_OnErroDelegate = null;
+        }
+    }
+}

@@ -1,0 +1,109 @@
+namespace fenraRel
+{
+    using System.Collections;
+    using System.Reflection;
+    using System.Runtime.InteropServices;
+    using System.Runtime.InteropServices.ComTypes;
+
+    /// <summary>
+    /// Bridges .NET OnErro handlers to the COM source's connection point, with one sink and cookie
+    /// per subscriber.
+    /// </summary>
+    [ClassInterface(ClassInterfaceType.None)]
+    internal sealed class __clsProUtilOutros_EventProvider : __clsProUtilOutros_Event, System.IDisposable
+    {
+        private IConnectionPointContainer m_ConnectionPointContainer;
+        private ArrayList m_aEventSinkHelpers;
+        private IConnectionPoint m_ConnectionPoint;
+
+        /// <summary>
+        /// This also reruns after the last subscriber leaves, because removal clears both fields.
+        /// </summary>
+        private void Init()
+        {
+            System.Guid guidReserved1;
+            IConnectionPoint point;
+
+            guidReserved1 = new System.Guid(new byte[] { 0x56, 0x72, 0x71, 0x5c, 0xf3, 0x25, 0xc3, 0x4a, 180, 0xdf, 11, 10, 0x26, 0xc4, 0xc0, 0xd4 });
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref guidReserved1, out point);
+            this.m_ConnectionPoint = point;
+            this.m_aEventSinkHelpers = new ArrayList();
+        }
+
+        [PreserveSig]
+        public void add_OnErro(__clsProUtilOutros_OnErroEventHandler value)
+        {
+            // Locking on this serializes add and remove.
+            System.Threading.Monitor.Enter(this);
+            try
+            {
+                if (this.m_ConnectionPoint == null)
+                {
+                    this.Init();
+                }
+                __clsProUtilOutros_SinkHelper helper = new __clsProUtilOutros_SinkHelper();
+                int pdwCookie = 0;
+                // The helper is stored only after Advise succeeds, so a failed Advise leaves the
+                // list unchanged.
+                this.m_ConnectionPoint.Advise(helper, out pdwCookie);
+                helper.m_dwCookie = pdwCookie;
+                helper.m_OnErroDelegate = value;
+                this.m_aEventSinkHelpers.Add(helper);
+            }
+            finally
+            {
+                System.Threading.Monitor.Exit(this);
+            }
+        }
+
+        [PreserveSig]
+        public void remove_OnErro(__clsProUtilOutros_OnErroEventHandler value)
+        {
+            System.Threading.Monitor.Enter(this);
+            try
+            {
+                if (this.m_aEventSinkHelpers != null)
+                {
+                    int count = this.m_aEventSinkHelpers.Count;
+                    // Only the first match is removed, so a handler added twice needs two
+                    // removals. A null value never matches.
+                    for (int i = 0; i < count; i++)
+                    {
+                        __clsProUtilOutros_SinkHelper helper = (__clsProUtilOutros_SinkHelper) this.m_aEventSinkHelpers[i];
+                        if ((helper.m_OnErroDelegate != null) && helper.m_OnErroDelegate.Equals(value))
+                        {
+                            this.m_aEventSinkHelpers.RemoveAt(i);
+                            this.m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                            // count was read before RemoveAt, so a value of 1 means the list is
+                            // now empty.
+                            if (count <= 1)
+                            {
+                                Marshal.ReleaseComObject(this.m_ConnectionPoint);
+                                this.m_ConnectionPoint = null;
+                                this.m_aEventSinkHelpers = null;
+                            }
+                            break;
+                        }
+                    }
+                }
+            }
+            finally
+            {
+                System.Threading.Monitor.Exit(this);
+            }
+        }
+
+        public __clsProUtilOutros_EventProvider(object TypedObjectToProvideEventsFor)
+        {
+            // The cast throws unless the object is a connection point container. The connection
+            // point lookup waits for the first add.
+            this.m_ConnectionPointContainer = (IConnectionPointContainer) TypedObjectToProvideEventsFor;
+        }
+
+        public void Dispose()
+        {
+            typeof(__clsProUtilOutros_EventProvider).GetMethod("Finalize", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(this, null);
+            System.GC.SuppressFinalize(this);
+        }
+    }
+}

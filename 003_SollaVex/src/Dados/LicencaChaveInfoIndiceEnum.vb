@@ -1,0 +1,9 @@
+Namespace Dados
+Public Enum LicencaChaveInfoIndiceEnum
+    Hash
+    Tipo
+    VencimentoData
+    ToleranciaDiasQtd
+    ResilicaoSistemas
+End Enum
+End Namespace
