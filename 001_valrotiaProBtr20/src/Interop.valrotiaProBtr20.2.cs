@@ -11,7 +11,8 @@ namespace valrotiaProBtr20
 	[Guid("DC9956A2-20F4-45E4-AA1B-91E8D87D77B5")]
 	[TypeLibType((short) 16)]
 	[ComImport]
-	public interface clsProBtr20___v0
+	[CoClass(typeof(clsProBtr20Class))]
+	public interface clsProBtr20 : __clsProBtr20_Event
 	{
 		/// <summary>
 		/// Returns the component's error list object; it is marshalled as a COM interface, so
@@ -279,5 +280,22 @@ namespace valrotiaProBtr20
 		[MethodImpl(MethodImplOptions.InternalCall)]
 		[DispId(1610809350)]
 		public virtual extern void AdicionarErro([In] int v_lNumero, [In] [MarshalAs(UnmanagedType.BStr)] string v_sDescricao);
+
+		public virtual extern int Numero
+		{
+			[MethodImpl(MethodImplOptions.InternalCall)]
+			get;
+		}
+
+		public virtual extern string Descricao
+		{
+			[MethodImpl(MethodImplOptions.InternalCall)]
+			[return: MarshalAs(UnmanagedType.BStr)]
+			get;
+		}
+
+		public virtual extern event __clsProBtrErros_OnErroEventHandler OnErro;
+
+		public virtual extern event __clsProBtrErros_OnLocalizaErroEventHandler OnLocalizaErro;
 	}
 }

@@ -107,5 +107,147 @@ namespace valrotiaProBtr20
         [DispId(0x6803001f)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_ComposicaoChave([In] byte v_bNumeroChave);
+
+        /// <summary>
+        /// The properties of the coclass interface, bound by dispatch id like the methods above.
+        /// </summary>
+        [DispId(1745027085)]
+        public virtual extern clsProBtrErros Erro
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027085)]
+            [return: MarshalAs(UnmanagedType.Interface)]
+            get;
+        }
+
+        [DispId(1745027084)]
+        public virtual extern string Buffer
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027084)]
+            [return: MarshalAs(UnmanagedType.BStr)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027084)]
+            [param: In]
+            [param: MarshalAs(UnmanagedType.BStr)]
+            set;
+        }
+
+        [DispId(1745027083)]
+        public virtual extern string Chave
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027083)]
+            [return: MarshalAs(UnmanagedType.BStr)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027083)]
+            [param: In]
+            [param: MarshalAs(UnmanagedType.BStr)]
+            set;
+        }
+
+        [DispId(1745027082)]
+        public virtual extern byte NumeroChave
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027082)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027082)]
+            [param: In]
+            set;
+        }
+
+        [DispId(1745027081)]
+        public virtual extern string NomeProprietario
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027081)]
+            [return: MarshalAs(UnmanagedType.BStr)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027081)]
+            [param: In]
+            [param: MarshalAs(UnmanagedType.BStr)]
+            set;
+        }
+
+        [DispId(1745027080)]
+        public virtual extern ProBtr20_ModoAberturaEnum ModoAbertura
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027080)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027080)]
+            [param: In]
+            set;
+        }
+
+        [DispId(1745027079)]
+        public virtual extern ProBtr20_EsperaEnum Espera
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027079)]
+            get;
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027079)]
+            [param: In]
+            set;
+        }
+
+        [DispId(1745027078)]
+        public virtual extern int QuantidadeRegistros
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027078)]
+            get;
+        }
+
+        [DispId(1745027077)]
+        public virtual extern short TamanhoBuffer
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027077)]
+            get;
+        }
+
+        [DispId(1745027076)]
+        public virtual extern string VersaoBtrieve
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027076)]
+            [return: MarshalAs(UnmanagedType.BStr)]
+            get;
+        }
+
+        [DispId(1745027075)]
+        public virtual extern byte QuantidadeChaves
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027075)]
+            get;
+        }
+
+        [DispId(1745027072)]
+        public virtual extern bool ArquivoAberto
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027072)]
+            get;
+        }
+
+        [IndexerName("TamanhoChave")]
+        [DispId(1745027074)]
+        public virtual extern short this[[In] byte v_bNumeroChave]
+        {
+            [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime)]
+            [DispId(1745027074)]
+            get;
+        }
+
+        public virtual extern event __clsProBtr20_OnErroEventHandler OnErro;
     }
 }

@@ -99,7 +99,7 @@ namespace fenraRel
 
         public void Dispose()
         {
-            this.Finalize();
+            typeof(__clsProUtilRegistroWin_EventProvider).GetMethod("Finalize", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(this, null);
             GC.SuppressFinalize(this);
         }
     }

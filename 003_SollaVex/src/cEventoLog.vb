@@ -36,6 +36,6 @@ Public Class cEventoLog
     End Sub
 
     Private Shared Sub UnhandledException(ByVal sender As Object, ByVal e As UnhandledExceptionEventArgs)
-        GravarErro(e.ExceptionObject)
+        GravarErro(e.ExceptionObject.ToString)
     End Sub
 End Class

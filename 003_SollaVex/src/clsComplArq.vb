@@ -81,7 +81,7 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Me.VerificarInstancia = True Then
-            RetornarQuantidadeSegmentos = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).QuantidadeSegmentos(v_bNumeroChave)
+            RetornarQuantidadeSegmentos = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).get_QuantidadeSegmentos(v_bNumeroChave)
             ' The value is read first and Erro.Numero is checked afterwards. A nonzero code after
             ' the read replaces whatever was read with 0.
             If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero <> 0 Then
@@ -223,7 +223,7 @@ TrataErro:
 #End Region
 
 #Region "Funções Públicas"
-    Public Function IniciarTransacao(Optional ByVal v_enModoTransacao As valrotiaProBtr20.ProBtr20_ModoTransacaoEnum = valrotiaProBtr20.ProBtr20_ModoTransacaoEnum.enPROBTR20MODOTRAN_Normal) As Boolean
+    Public Function IniciarTransacao(Optional ByVal v_enModoTransacao As valrotiaProBtr20.ProBtr20_ModoTransacaoEnum = valrotiaProBtr20.ProBtr20_ModoTransacaoEnum.enPBMT_Normal) As Boolean
         On Error GoTo TrataErro
         ' Starts as False, so any path that misses the success branch reports failure.
         IniciarTransacao = False
@@ -302,7 +302,7 @@ TrataErro:
         RaiseEvent OnErro(Err.Number, Err.Description)
     End Function
 
-    Public Function DefinirProprietario(ByVal v_sNomeProprietario As String, Optional ByVal v_enModoBloqueio As valrotiaProBtr20.ProBtr20_ModoBloqueioProprietarioEnum = valrotiaProBtr20.ProBtr20_ModoBloqueioProprietarioEnum.enPROBTR20MODOBLOQPROP_TodosArquivos) As Boolean
+    Public Function DefinirProprietario(ByVal v_sNomeProprietario As String, Optional ByVal v_enModoBloqueio As valrotiaProBtr20.ProBtr20_ModoBloqueioProprietarioEnum = valrotiaProBtr20.ProBtr20_ModoBloqueioProprietarioEnum.enPBMBP_NegaTodoAcesso_SemCriptografia) As Boolean
         On Error GoTo TrataErro
 
         DefinirProprietario = Me.p_objProBtr20.DefinirProprietario(v_sNomeProprietario, v_enModoBloqueio)

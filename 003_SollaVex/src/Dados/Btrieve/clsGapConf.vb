@@ -285,7 +285,7 @@ Trata_Erro:
         ConfigurarErro(Err.Number, Err.Description)
 
     End Function
-    Private Function Abrir(Optional ByVal v_eModoAbertura As ProBtr20_ModoAberturaEnum = ProBtr20_ModoAberturaEnum.ProBtr20_NormalAutomatico, Optional ByVal v_sNomeProprietario As String = "") As Boolean
+    Private Function Abrir(Optional ByVal v_eModoAbertura As ProBtr20_ModoAberturaEnum = ProBtr20_ModoAberturaEnum.enPBMA_Normal, Optional ByVal v_sNomeProprietario As String = "") As Boolean
 
         On Error GoTo Trata_Erro
 
@@ -369,9 +369,9 @@ Trata_Erro:
 
         p_blIncluindoRegistro = True
 
-        ' Blanks every character but keeps the length, so Id and Valor can then be written into
-        ' their slices.
-        p_sBuffer = Space(Len(p_sBuffer))
+        ' A blank record of the record length given to Criar (512), so Id and Valor can then be
+        ' written into their slices.
+        p_sBuffer = Space(512)
 
         Exit Sub
 
@@ -1028,7 +1028,7 @@ Trata_Erro:
         ' becomes the key "7  ".
         MontarChave0(v_eId)
 
-        If Ler(ProBtr20_OperacaoLeituraEnum.ProBtr20_IgualE0_MaiorIgual) Then
+        If Ler(ProBtr20_OperacaoLeituraEnum.enPBOP_Igual) Then
 
             If Not PreencherPropriedade(v_eId, Me.Valor) Then
 
@@ -1077,7 +1077,7 @@ Trata_Erro:
 
         MontarChave0("")
 
-        Ler(ProBtr20_OperacaoLeituraEnum.ProBtr20_PrimeiroE0_Proximo)
+        Ler(ProBtr20_OperacaoLeituraEnum.enPBOP_Primeiro)
 
         ' The loop ends only when ErroNumero becomes non-zero, so reaching the end of the records
         ' must leave an error number set. That number is still set when the method returns True.
@@ -1089,7 +1089,7 @@ Trata_Erro:
 
             End If
 
-            Ler(ProBtr20_OperacaoLeituraEnum.ProBtr20_ProximoE0_Proximo)
+            Ler(ProBtr20_OperacaoLeituraEnum.enPBOP_Proximo)
 
         Loop
 
@@ -1581,7 +1581,7 @@ Trata_Erro:
         ' A successful read positions the file layer on the existing record and clears
         ' p_blIncluindoRegistro. Gravar then updates that record in place instead of inserting a
         ' second one with the same key.
-        If Not Ler(ProBtr20_OperacaoLeituraEnum.ProBtr20_IgualE0_MaiorIgual) Then
+        If Not Ler(ProBtr20_OperacaoLeituraEnum.enPBOP_Igual) Then
 
             ' Btrieve status 4 (key not found) and 9 (end of file) mean no record exists for this
             ' Id yet, so a new one is started. Any other status aborts the write.

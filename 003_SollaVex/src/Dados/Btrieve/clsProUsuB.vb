@@ -852,7 +852,7 @@ Criar_Erro:
         Call ConfigurarErro(Err.Number, Err.Description)
     End Function
 
-    Public Function Abrir(Optional ByVal v_eModoAbertura As valrotiaProBtr20.ProBtr20_ModoAberturaEnum = valrotiaProBtr20.ProBtr20_ModoAberturaEnum.ProBtr20_ModoAbertura_Normal, Optional ByVal v_sNomeProprietario As String = "") As Boolean
+    Public Function Abrir(Optional ByVal v_eModoAbertura As valrotiaProBtr20.ProBtr20_ModoAberturaEnum = valrotiaProBtr20.ProBtr20_ModoAberturaEnum.enPBMA_Normal, Optional ByVal v_sNomeProprietario As String = "") As Boolean
 
         On Error GoTo Abrir_Erro
 
@@ -1534,7 +1534,7 @@ p_objComplementosArquivo_OnErro_Erro:
         Call ConfigurarErro(Err.Number, Err.Description)
     End Sub
 
-    Private Sub p_objProBtr20_OnErro(ByVal v_lNumero As Integer, ByVal v_sDescricao As String)
+    Private Sub p_objProBtr20_OnErro(ByVal v_lNumero As Integer, ByVal v_sDescricao As String) Handles p_objProBtr20.OnErro
 
         On Error GoTo p_objProBtr20_OnErro_Erro
 

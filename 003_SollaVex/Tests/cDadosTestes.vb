@@ -1,0 +1,142 @@
+Imports System.IO
+Imports System.Net
+Imports SollaVex.Dados
+Imports SollaVex.Dados.Btrieve
+Imports valrotiaProBtr20
+
+''' <summary>
+''' The records files through clsProUsuB and clsGapConf, the proxy configuration, and the event log.
+''' </summary>
+Public Class cDadosTestes
+
+    Public Sub New()
+        cAmbienteTeste.Preparar(v_blComCliente:=False)
+    End Sub
+
+    Private Shared Function AbrirProUsuB() As clsProUsuB
+        Dim oProUsuB As New clsProUsuB
+        oProUsuB.Diretorio = cDDiretorios.ObterDirP
+        Assert.True(oProUsuB.Criar() AndAlso oProUsuB.Abrir(), oProUsuB.ErroDescricao)
+        oProUsuB.AdicionarNovo()
+        oProUsuB.SiglaAplicativo = "PROGESTAO"
+        oProUsuB.SerieNumero = "123456.111111.22222222.3333"
+        Return oProUsuB
+    End Function
+
+    <Fact>
+    Public Sub ProUsuB_GravaLeEExcluiORegistroPelaChave()
+        Using oProUsuB As clsProUsuB = AbrirProUsuB()
+            oProUsuB.DataCancelamento(3) = "20301231"
+            Assert.True(oProUsuB.Gravar(), oProUsuB.ErroDescricao)
+
+            oProUsuB.MontarChave0("PROGESTAO")
+            Assert.True(oProUsuB.Ler(ProBtr20_OperacaoLeituraEnum.enPBOP_Igual), oProUsuB.ErroDescricao)
+            Assert.Equal("123456.111111.22222222.3333", oProUsuB.SerieNumero)
+            Assert.Equal("20301231", oProUsuB.DataCancelamento(3))
+
+            Assert.True(oProUsuB.Excluir(), oProUsuB.ErroDescricao)
+            Assert.False(oProUsuB.Ler(ProBtr20_OperacaoLeituraEnum.enPBOP_Igual))
+            Assert.Equal(4, oProUsuB.ErroNumero)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProUsuB_RecusaSerieNumeroEDataCancelamentoInvalidos()
+        Using oProUsuB As clsProUsuB = AbrirProUsuB()
+            oProUsuB.SerieNumero = "123456-111111-22222222-3333"
+            Assert.False(oProUsuB.Gravar())
+            Assert.Equal(100952, oProUsuB.ErroNumero)
+
+            oProUsuB.SerieNumero = "123456.111111.22222222.3333"
+            oProUsuB.DataCancelamento(9) = "20301332"
+            Assert.False(oProUsuB.Gravar())
+            Assert.Equal(101014, oProUsuB.ErroNumero)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClienteInfo_ObtemOCodigoDoPROUSUBOuFalhaSemEle()
+        Dim ex As Exceptions.cBelvevikVb6Exception = Assert.Throws(Of Exceptions.cBelvevikVb6Exception)(Function() cDClienteInfo.ObterCodigo())
+        Assert.Equal(100948, ex.Numero)
+
+        Using oProUsuB As clsProUsuB = AbrirProUsuB()
+            Assert.True(oProUsuB.Gravar(), oProUsuB.ErroDescricao)
+        End Using
+        Assert.Equal("123456", cDClienteInfo.ObterCodigo())
+    End Sub
+
+    <Fact>
+    Public Sub GapConf_GravaEReleAsConfiguracoesComASenhaCriptografada()
+        Using oGapConf As New clsGapConf
+            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
+            Assert.True(oGapConf.LerConfiguracoes(), oGapConf.ErroDescricao)
+            oGapConf.ConexaoSoapProxyAtivo = True
+            oGapConf.ConexaoSoapProxyServidor = "proxy.local"
+            oGapConf.ConexaoSoapProxyPorta = 3128
+            oGapConf.ConexaoSoapProxyUsuario = "DOMINIO\usuario"
+            oGapConf.ConexaoSoapProxySenha = "senha-secreta"
+            Assert.True(oGapConf.GravarConfiguracoes(), oGapConf.ErroDescricao)
+        End Using
+        Assert.DoesNotContain("senha-secreta", File.ReadAllText(cDDiretorios.ObterDirP & "/GAP/GAPCONF.BTR", Text.Encoding.GetEncoding(28591)))
+
+        Using oGapConf As New clsGapConf
+            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
+            Assert.True(oGapConf.LerConfiguracoes(), oGapConf.ErroDescricao)
+            Assert.True(oGapConf.ConexaoSoapProxyAtivo)
+            Assert.Equal("proxy.local", oGapConf.ConexaoSoapProxyServidor)
+            Assert.Equal(3128S, oGapConf.ConexaoSoapProxyPorta)
+            Assert.Equal("DOMINIO\usuario", oGapConf.ConexaoSoapProxyUsuario)
+            Assert.Equal("senha-secreta", oGapConf.ConexaoSoapProxySenha)
+            Assert.Equal(45S, oGapConf.ConexaoFtpTempoEspera)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GapConf_LerConfiguracaoSemRegistroDaOPadrao()
+        Using oGapConf As New clsGapConf
+            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
+            oGapConf.ConexaoSoapProxyPorta = 1
+            Assert.True(oGapConf.LerConfiguracao(clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxyPorta), oGapConf.ErroDescricao)
+            Assert.Equal(8080S, oGapConf.ConexaoSoapProxyPorta)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProxyConfiguracao_UsaOProxySoapAtivoDoGAPCONF()
+        Using oGapConf As New clsGapConf
+            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
+            Assert.True(oGapConf.LerConfiguracoes(), oGapConf.ErroDescricao)
+            oGapConf.ConexaoSoapProxyAtivo = True
+            oGapConf.ConexaoSoapProxyServidor = "proxy.local"
+            oGapConf.ConexaoSoapProxyPorta = 3128
+            oGapConf.ConexaoSoapProxyUsuario = "DOMINIO\usuario"
+            oGapConf.ConexaoSoapProxySenha = "senha-secreta"
+            Assert.True(oGapConf.GravarConfiguracoes(), oGapConf.ErroDescricao)
+        End Using
+        Dim oProxyAnterior As IWebProxy = WebRequest.DefaultWebProxy
+
+        Try
+            Call New cProxyConfiguracao().Configurar()
+
+            Dim oProxy As WebProxy = Assert.IsType(Of WebProxy)(WebRequest.DefaultWebProxy)
+            Assert.Equal(New Uri("http://proxy.local:3128/"), oProxy.Address)
+            Dim oCredencial As NetworkCredential = oProxy.Credentials.GetCredential(oProxy.Address, "Basic")
+            Assert.Equal({"DOMINIO", "usuario", "senha-secreta"}, {oCredencial.Domain, oCredencial.UserName, oCredencial.Password})
+        Finally
+            WebRequest.DefaultWebProxy = oProxyAnterior
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EventoLog_GravaInformacoesEErros()
+        Dim sMarca As String = Guid.NewGuid().ToString
+
+        cEventoLog.GravarInformacao("Informação " & sMarca)
+        cEventoLog.GravarErro("Contexto " & sMarca, New InvalidOperationException("falha"))
+
+        Dim aoEventos() As EventLogEntry = cAmbienteTeste.EventosLog().Where(Function(e) e.Message.Contains(sMarca)).ToArray
+        Assert.Equal({EventLogEntryType.Information, EventLogEntryType.Error}, aoEventos.Select(Function(e) e.EntryType).ToArray)
+        Assert.Contains("InvalidOperationException: falha", aoEventos(1).Message)
+    End Sub
+
+End Class
