@@ -65,8 +65,7 @@ Public Class cDadosTestes
         Assert.Equal("123456", cDClienteInfo.ObterCodigo())
     End Sub
 
-    <Fact>
-    Public Sub GapConf_GravaEReleAsConfiguracoesComASenhaCriptografada()
+    Private Shared Sub GravarProxySoapAtivo()
         Using oGapConf As New clsGapConf
             oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
             Assert.True(oGapConf.LerConfiguracoes(), oGapConf.ErroDescricao)
@@ -77,6 +76,11 @@ Public Class cDadosTestes
             oGapConf.ConexaoSoapProxySenha = "senha-secreta"
             Assert.True(oGapConf.GravarConfiguracoes(), oGapConf.ErroDescricao)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub GapConf_GravaEReleAsConfiguracoesComASenhaCriptografada()
+        GravarProxySoapAtivo()
         Assert.DoesNotContain("senha-secreta", File.ReadAllText(cDDiretorios.ObterDirP & "/GAP/GAPCONF.BTR", Text.Encoding.GetEncoding(28591)))
 
         Using oGapConf As New clsGapConf
@@ -103,16 +107,7 @@ Public Class cDadosTestes
 
     <Fact>
     Public Sub ProxyConfiguracao_UsaOProxySoapAtivoDoGAPCONF()
-        Using oGapConf As New clsGapConf
-            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
-            Assert.True(oGapConf.LerConfiguracoes(), oGapConf.ErroDescricao)
-            oGapConf.ConexaoSoapProxyAtivo = True
-            oGapConf.ConexaoSoapProxyServidor = "proxy.local"
-            oGapConf.ConexaoSoapProxyPorta = 3128
-            oGapConf.ConexaoSoapProxyUsuario = "DOMINIO\usuario"
-            oGapConf.ConexaoSoapProxySenha = "senha-secreta"
-            Assert.True(oGapConf.GravarConfiguracoes(), oGapConf.ErroDescricao)
-        End Using
+        GravarProxySoapAtivo()
         Dim oProxyAnterior As IWebProxy = WebRequest.DefaultWebProxy
 
         Try

@@ -22,6 +22,16 @@ Public Class cNLicenciamentoTestes
     End Sub
 
     <Fact>
+    Public Sub Hash_DaOMesmoResultadoEmChamadasSimultaneas()
+        Dim asEsperados() As String = Enumerable.Range(0, 400).Select(Function(i) cHash.CalcularMd5("entrada " & i)).ToArray
+        Dim asObtidos(399) As String
+
+        Threading.Tasks.Parallel.For(0, 400, Sub(i) asObtidos(i) = cHash.CalcularMd5("entrada " & i))
+
+        Assert.Equal(asEsperados, asObtidos)
+    End Sub
+
+    <Fact>
     Public Sub LicenciarOffLine_RecusaSubChavesEGravaOUltimoErro()
         Dim oNLicenciamento As New cNLicenciamento
         cDLicParamXml.ObterInstancia.Gravar(New cPLicParamXml)

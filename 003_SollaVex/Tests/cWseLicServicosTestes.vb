@@ -122,6 +122,7 @@ Public Class cLicServicoWindowsTestes
         Chamar(oServico, "OnStop")
         Assert.False(Responde())
         Chamar(oServico, "OnContinue")
+        Assert.True(Responde())
         Chamar(oServico, "OnShutdown")
         Assert.False(Responde())
     End Sub

@@ -10,10 +10,12 @@ Public Class cHash
         Dim abHash() As Byte
 
         abHash = System.Text.Encoding.ASCII.GetBytes(v_sEntrada)
-        If p_oMd5 Is Nothing Then
-            p_oMd5 = New MD5CryptoServiceProvider
-        End If
-        abHash = p_oMd5.ComputeHash(abHash)
+        SyncLock GetType(cHash)
+            If p_oMd5 Is Nothing Then
+                p_oMd5 = New MD5CryptoServiceProvider
+            End If
+            abHash = p_oMd5.ComputeHash(abHash)
+        End SyncLock
         For Each bHash As Byte In abHash
             sHash = sHash & bHash.ToString("x2")
         Next
@@ -26,10 +28,12 @@ Public Class cHash
         Dim abHash() As Byte
 
         abHash = System.Text.Encoding.ASCII.GetBytes(v_sEntrada)
-        If p_oSha1 Is Nothing Then
-            p_oSha1 = New SHA1CryptoServiceProvider
-        End If
-        abHash = p_oSha1.ComputeHash(abHash)
+        SyncLock GetType(cHash)
+            If p_oSha1 Is Nothing Then
+                p_oSha1 = New SHA1CryptoServiceProvider
+            End If
+            abHash = p_oSha1.ComputeHash(abHash)
+        End SyncLock
         For Each bHash As Byte In abHash
             sHash = sHash & bHash.ToString("x2")
         Next
