@@ -93,6 +93,18 @@ Public Class cDadosTestes
             Assert.Equal("senha-secreta", oGapConf.ConexaoSoapProxySenha)
             Assert.Equal(45S, oGapConf.ConexaoFtpTempoEspera)
         End Using
+
+        ' A new instance writes with no read before it: it opens the file itself.
+        Using oGapConf As New clsGapConf
+            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
+            oGapConf.ConexaoSoapProxyPorta = 8081
+            Assert.True(oGapConf.GravarConfiguracoes(), oGapConf.ErroDescricao)
+        End Using
+        Using oGapConf As New clsGapConf
+            oGapConf.Diretorio = cDDiretorios.ObterDirP & "\GAP"
+            Assert.True(oGapConf.LerConfiguracao(clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxyPorta), oGapConf.ErroDescricao)
+            Assert.Equal(8081S, oGapConf.ConexaoSoapProxyPorta)
+        End Using
     End Sub
 
     <Fact>
@@ -132,6 +144,10 @@ Public Class cDadosTestes
         Dim aoEventos() As EventLogEntry = cAmbienteTeste.EventosLog().Where(Function(e) e.Message.Contains(sMarca)).ToArray
         Assert.Equal({EventLogEntryType.Information, EventLogEntryType.Error}, aoEventos.Select(Function(e) e.EntryType).ToArray)
         Assert.Contains("InvalidOperationException: falha", aoEventos(1).Message)
+
+        ' The handler that Preparar adds for the process's unhandled exceptions logs them as errors.
+        GetType(cEventoLog).GetMethod("UnhandledException", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Nothing, New UnhandledExceptionEventArgs(New InvalidOperationException("sem tratamento " & sMarca), True)})
+        Assert.Contains(cAmbienteTeste.EventosLog(), Function(e) e.EntryType = EventLogEntryType.Error AndAlso e.Message.Contains("InvalidOperationException: sem tratamento " & sMarca))
     End Sub
 
 End Class

@@ -1293,8 +1293,8 @@ Trata_Erro:
     End Function
 
     ''' <summary>
-    ''' This method does not open the file itself. It relies on an earlier LerConfiguracao or
-    ''' LerConfiguracoes on this instance having opened it through AbrirGapConf.
+    ''' Opens the file through AbrirGapConf, as the reads do, or reuses the one an earlier read on
+    ''' this instance opened.
     ''' </summary>
     Public Function GravarConfiguracoes() As Boolean
 
@@ -1303,6 +1303,12 @@ Trata_Erro:
         GravarConfiguracoes = False
 
         If Not IniciarMetodoPublico() Then
+
+            Exit Function
+
+        End If
+
+        If Not AbrirGapConf() Then
 
             Exit Function
 
