@@ -21,12 +21,12 @@ namespace fenraRel
         /// </summary>
         private void Init()
         {
-            System.Guid guidReserved1;
-            IConnectionPoint point;
+            System.Guid riid;
+            IConnectionPoint connectionPoint;
 
-            guidReserved1 = new System.Guid(new byte[] { 60, 0xa3, 0xb9, 0xf5, 0xed, 0x1c, 0xfc, 0x4e, 0xa2, 0x26, 0xd0, 0x31, 0xa1, 0x6b, 8, 210 });
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref guidReserved1, out point);
-            this.m_ConnectionPoint = point;
+            riid = new System.Guid(new byte[] { 60, 0xa3, 0xb9, 0xf5, 0xed, 0x1c, 0xfc, 0x4e, 0xa2, 0x26, 0xd0, 0x31, 0xa1, 0x6b, 8, 210 });
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -93,11 +93,11 @@ namespace fenraRel
             }
         }
 
-        public __clsComplArq_EventProvider(object TypedObjectToProvideEventsFor)
+        public __clsComplArq_EventProvider(object targetObject)
         {
             // The cast throws unless the object is a connection point container. The connection
             // point lookup waits for the first add.
-            this.m_ConnectionPointContainer = (IConnectionPointContainer) TypedObjectToProvideEventsFor;
+            this.m_ConnectionPointContainer = (IConnectionPointContainer) targetObject;
         }
 
         public void Dispose()

@@ -21,12 +21,12 @@ namespace fenraRel
         /// </summary>
         private void Init()
         {
-            System.Guid guidReserved1;
-            IConnectionPoint point;
+            System.Guid riid;
+            IConnectionPoint connectionPoint;
 
-            guidReserved1 = new System.Guid(new byte[] { 0xa8, 0xed, 0x9f, 0x79, 0xfd, 0x1a, 0x23, 0x4d, 0xba, 0xe2, 14, 0xed, 120, 180, 11, 0xbb });
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref guidReserved1, out point);
-            this.m_ConnectionPoint = point;
+            riid = new System.Guid(new byte[] { 0xa8, 0xed, 0x9f, 0x79, 0xfd, 0x1a, 0x23, 0x4d, 0xba, 0xe2, 14, 0xed, 120, 180, 11, 0xbb });
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -93,11 +93,11 @@ namespace fenraRel
             }
         }
 
-        public __clsProUtilBaseDados_EventProvider(object TypedObjectToProvideEventsFor)
+        public __clsProUtilBaseDados_EventProvider(object targetObject)
         {
             // The cast throws unless the object is a connection point container. The connection
             // point lookup waits for the first add.
-            this.m_ConnectionPointContainer = (IConnectionPointContainer) TypedObjectToProvideEventsFor;
+            this.m_ConnectionPointContainer = (IConnectionPointContainer) targetObject;
         }
 
         public void Dispose()

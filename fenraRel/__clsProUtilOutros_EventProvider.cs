@@ -21,12 +21,12 @@ namespace fenraRel
         /// </summary>
         private void Init()
         {
-            System.Guid guidReserved1;
-            IConnectionPoint point;
+            System.Guid riid;
+            IConnectionPoint connectionPoint;
 
-            guidReserved1 = new System.Guid(new byte[] { 0x56, 0x72, 0x71, 0x5c, 0xf3, 0x25, 0xc3, 0x4a, 180, 0xdf, 11, 10, 0x26, 0xc4, 0xc0, 0xd4 });
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref guidReserved1, out point);
-            this.m_ConnectionPoint = point;
+            riid = new System.Guid(new byte[] { 0x56, 0x72, 0x71, 0x5c, 0xf3, 0x25, 0xc3, 0x4a, 180, 0xdf, 11, 10, 0x26, 0xc4, 0xc0, 0xd4 });
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -93,11 +93,11 @@ namespace fenraRel
             }
         }
 
-        public __clsProUtilOutros_EventProvider(object TypedObjectToProvideEventsFor)
+        public __clsProUtilOutros_EventProvider(object targetObject)
         {
             // The cast throws unless the object is a connection point container. The connection
             // point lookup waits for the first add.
-            this.m_ConnectionPointContainer = (IConnectionPointContainer) TypedObjectToProvideEventsFor;
+            this.m_ConnectionPointContainer = (IConnectionPointContainer) targetObject;
         }
 
         public void Dispose()

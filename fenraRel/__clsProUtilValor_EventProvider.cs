@@ -21,12 +21,12 @@ namespace fenraRel
         /// </summary>
         private void Init()
         {
-            System.Guid guidReserved1;
-            IConnectionPoint point;
+            System.Guid riid;
+            IConnectionPoint connectionPoint;
 
-            guidReserved1 = new System.Guid(new byte[] { 0xd3, 0xc9, 0x34, 0xe7, 0x10, 0xe5, 0xff, 0x45, 0xa9, 0x7e, 0xa3, 0xca, 0x81, 0xf4, 0xce, 0xda });
-            this.m_ConnectionPointContainer.FindConnectionPoint(ref guidReserved1, out point);
-            this.m_ConnectionPoint = point;
+            riid = new System.Guid(new byte[] { 0xd3, 0xc9, 0x34, 0xe7, 0x10, 0xe5, 0xff, 0x45, 0xa9, 0x7e, 0xa3, 0xca, 0x81, 0xf4, 0xce, 0xda });
+            this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out connectionPoint);
+            this.m_ConnectionPoint = connectionPoint;
             this.m_aEventSinkHelpers = new ArrayList();
         }
 
@@ -93,11 +93,11 @@ namespace fenraRel
             }
         }
 
-        public __clsProUtilValor_EventProvider(object TypedObjectToProvideEventsFor)
+        public __clsProUtilValor_EventProvider(object targetObject)
         {
             // The cast throws unless the object is a connection point container. The connection
             // point lookup waits for the first add.
-            this.m_ConnectionPointContainer = (IConnectionPointContainer) TypedObjectToProvideEventsFor;
+            this.m_ConnectionPointContainer = (IConnectionPointContainer) targetObject;
         }
 
         public void Dispose()

@@ -27,7 +27,7 @@ namespace fenraRel
         /// Swapping the two parameters would break the call even though it still compiles.
         /// </summary>
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027094)]
-        public virtual extern void set_EstacaoPermitida0([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida0([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         /// <summary>
         /// The permitted-station ids count down by one from slot 0 to slot 9, so slot n has the id
         /// of slot 0 minus n. For example, slot 1 is 1745027094 - 1 = 1745027093.
@@ -36,47 +36,47 @@ namespace fenraRel
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida1([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027093)]
-        public virtual extern void set_EstacaoPermitida1([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida1([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027092)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida2([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027092)]
-        public virtual extern void set_EstacaoPermitida2([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida2([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027091)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida3([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027091)]
-        public virtual extern void set_EstacaoPermitida3([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida3([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027090)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida4([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027090)]
-        public virtual extern void set_EstacaoPermitida4([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida4([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027089)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida5([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027089)]
-        public virtual extern void set_EstacaoPermitida5([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida5([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027088)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida6([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027088)]
-        public virtual extern void set_EstacaoPermitida6([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida6([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027087)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida7([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027087)]
-        public virtual extern void set_EstacaoPermitida7([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida7([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027086)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida8([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027086)]
-        public virtual extern void set_EstacaoPermitida8([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida8([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027085)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoPermitida9([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027085)]
-        public virtual extern void set_EstacaoPermitida9([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoPermitida9([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         /// <summary>
         /// The remote-station ids also count down from slot 0, again with slot n at slot 0 minus n.
         /// For example, slot 9 is 1745027083 - 9 = 1745027074. The id 1745027084 sits between the
@@ -86,52 +86,52 @@ namespace fenraRel
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota0([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027083)]
-        public virtual extern void set_EstacaoRemota0([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota0([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027082)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota1([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027082)]
-        public virtual extern void set_EstacaoRemota1([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota1([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027081)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota2([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027081)]
-        public virtual extern void set_EstacaoRemota2([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota2([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027080)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota3([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027080)]
-        public virtual extern void set_EstacaoRemota3([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota3([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027079)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota4([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027079)]
-        public virtual extern void set_EstacaoRemota4([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota4([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027078)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota5([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027078)]
-        public virtual extern void set_EstacaoRemota5([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota5([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027077)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota6([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027077)]
-        public virtual extern void set_EstacaoRemota6([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota6([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027076)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota7([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027076)]
-        public virtual extern void set_EstacaoRemota7([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota7([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027075)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota8([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027075)]
-        public virtual extern void set_EstacaoRemota8([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota8([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027074)]
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_EstacaoRemota9([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027074)]
-        public virtual extern void set_EstacaoRemota9([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_EstacaoRemota9([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         /// <summary>
         /// The cancellation date travels as a BStr string, not as a COM date, so any formatting or
         /// parsing happens in the caller or the component. It takes the same short index as the
@@ -141,7 +141,7 @@ namespace fenraRel
         [return: MarshalAs(UnmanagedType.BStr)]
         public virtual extern string get_DataCancelamento([In] short v_iIndex);
         [MethodImpl(MethodImplOptions.InternalCall, MethodCodeType = MethodCodeType.Runtime), DispId(1745027073)]
-        public virtual extern void set_DataCancelamento([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string p1);
+        public virtual extern void set_DataCancelamento([In] short v_iIndex, [MarshalAs(UnmanagedType.BStr), In] string v_sValor);
         /// <summary>
         /// The methods use a second, separate id range starting at 1610809381. The gap between
         /// 1610809384 and 1610809391 has no member here, so each DispId must still match the type

@@ -20,10 +20,10 @@ namespace valrotiaProBtr20
         {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint pConnectionPoint = null;
             // Interface ID of the outgoing interface whose connection point is looked up.
-            System.Guid tmp = new System.Guid(new byte[] {87, 92, 157, 250, 85, 147, 24, 74, 136, 159, 164, 217, 8, 159, 166, 190});
+            System.Guid riid = new System.Guid(new byte[] {87, 92, 157, 250, 85, 147, 24, 74, 136, 159, 164, 217, 8, 159, 166, 190});
             // A failed lookup surfaces as an exception, so neither field is assigned and the next
             // add retries.
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pConnectionPoint);
+            m_ConnectionPointContainer.FindConnectionPoint(ref riid, out pConnectionPoint);
             m_ConnectionPoint = pConnectionPoint;
             // Created together with the connection point so both are null or both are set once the
             // connection point is found.
@@ -47,14 +47,14 @@ namespace valrotiaProBtr20
                     }
                     // Every handler gets its own sink and its own Advise cookie, so adding the
                     // same delegate twice advises twice.
-                    __clsProBtrErros_SinkHelper cookie = new __clsProBtrErros_SinkHelper();
-                    int temp_Int32=0;
+                    __clsProBtrErros_SinkHelper helper = new __clsProBtrErros_SinkHelper();
+                    int pdwCookie = 0;
                     // Advise runs before the helper is listed, so a throwing Advise leaves the
                     // list unchanged.
-                    m_ConnectionPoint.Advise(cookie, out temp_Int32);
-                    cookie.m_dwCookie = temp_Int32;
-                    cookie.m_OnErroDelegate = value;
-                    this.m_aEventSinkHelpers.Add(cookie);
+                    m_ConnectionPoint.Advise(helper, out pdwCookie);
+                    helper.m_dwCookie = pdwCookie;
+                    helper.m_OnErroDelegate = value;
+                    this.m_aEventSinkHelpers.Add(helper);
                 }
                 finally
                 {
@@ -69,25 +69,24 @@ namespace valrotiaProBtr20
                     // A null list means nothing is attached, and removing then does nothing.
                     if ((this.m_aEventSinkHelpers != null))
                     {
-                        int temp_Int32=0;
-                        temp_Int32 = m_aEventSinkHelpers.Count;
+                        int count = m_aEventSinkHelpers.Count;
                         // The count is read once. This is safe because the loop stops right after
                         // its single RemoveAt.
-                        for (int i = 0; (i < temp_Int32); i = (i + 1))
+                        for (int i = 0; (i < count); i = (i + 1))
                         {
-                            __clsProBtrErros_SinkHelper cookie = ((__clsProBtrErros_SinkHelper)(m_aEventSinkHelpers[i]));
+                            __clsProBtrErros_SinkHelper helper = ((__clsProBtrErros_SinkHelper)(m_aEventSinkHelpers[i]));
                             // Delegate equality matches the same target and method. Only the first
                             // matching helper is removed, and a handler that was never added is
                             // ignored.
-                            if (((cookie.m_OnErroDelegate != null) 
-                                        && cookie.m_OnErroDelegate.Equals(value)))
+                            if (((helper.m_OnErroDelegate != null) 
+                                        && helper.m_OnErroDelegate.Equals(value)))
                             {
                                 this.m_aEventSinkHelpers.RemoveAt(i);
-                                m_ConnectionPoint.Unadvise(cookie.m_dwCookie);
+                                m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                                 // A count of 1 before removal means the list is now empty for both
                                 // events, not just this one. The connection point is released so
                                 // the next add looks it up anew.
-                                if ((temp_Int32 == 1))
+                                if ((count == 1))
                                 {
                                     System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                     this.m_ConnectionPoint = null;
@@ -116,12 +115,12 @@ namespace valrotiaProBtr20
                     {
                         this.Init();
                     }
-                    __clsProBtrErros_SinkHelper cookie = new __clsProBtrErros_SinkHelper();
-                    int temp_Int32=0;
-                    m_ConnectionPoint.Advise(cookie, out temp_Int32);
-                    cookie.m_dwCookie = temp_Int32;
-                    cookie.m_OnLocalizaErroDelegate = value;
-                    this.m_aEventSinkHelpers.Add(cookie);
+                    __clsProBtrErros_SinkHelper helper = new __clsProBtrErros_SinkHelper();
+                    int pdwCookie = 0;
+                    m_ConnectionPoint.Advise(helper, out pdwCookie);
+                    helper.m_dwCookie = pdwCookie;
+                    helper.m_OnLocalizaErroDelegate = value;
+                    this.m_aEventSinkHelpers.Add(helper);
                 }
                 finally
                 {
@@ -135,17 +134,16 @@ namespace valrotiaProBtr20
                 {
                     if ((this.m_aEventSinkHelpers != null))
                     {
-                        int temp_Int32=0;
-                        temp_Int32 = m_aEventSinkHelpers.Count;
-                        for (int i = 0; (i < temp_Int32); i = (i + 1))
+                        int count = m_aEventSinkHelpers.Count;
+                        for (int i = 0; (i < count); i = (i + 1))
                         {
-                            __clsProBtrErros_SinkHelper cookie = ((__clsProBtrErros_SinkHelper)(m_aEventSinkHelpers[i]));
-                            if (((cookie.m_OnLocalizaErroDelegate != null) 
-                                        && cookie.m_OnLocalizaErroDelegate.Equals(value)))
+                            __clsProBtrErros_SinkHelper helper = ((__clsProBtrErros_SinkHelper)(m_aEventSinkHelpers[i]));
+                            if (((helper.m_OnLocalizaErroDelegate != null) 
+                                        && helper.m_OnLocalizaErroDelegate.Equals(value)))
                             {
                                 this.m_aEventSinkHelpers.RemoveAt(i);
-                                m_ConnectionPoint.Unadvise(cookie.m_dwCookie);
-                                if ((temp_Int32 == 1))
+                                m_ConnectionPoint.Unadvise(helper.m_dwCookie);
+                                if ((count == 1))
                                 {
                                     System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                     this.m_ConnectionPoint = null;
@@ -197,8 +195,8 @@ namespace valrotiaProBtr20
         private void Init()
         {
             System.Runtime.InteropServices.ComTypes.IConnectionPoint pConnectionPoint = null;
-            System.Guid tmp = new System.Guid(new byte[] {53, 64, 168, 78, 168, 140, 177, 73, 150, 152, 234, 110, 253, 85, 182, 53});
-            m_ConnectionPointContainer.FindConnectionPoint(ref tmp, out pConnectionPoint);
+            System.Guid riid = new System.Guid(new byte[] {53, 64, 168, 78, 168, 140, 177, 73, 150, 152, 234, 110, 253, 85, 182, 53});
+            m_ConnectionPointContainer.FindConnectionPoint(ref riid, out pConnectionPoint);
             m_ConnectionPoint = pConnectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
@@ -214,12 +212,12 @@ namespace valrotiaProBtr20
                     {
                         this.Init();
                     }
-                    __clsProBtr20_SinkHelper cookie = new __clsProBtr20_SinkHelper();
-                    int temp_Int32=0;
-                    m_ConnectionPoint.Advise(cookie, out temp_Int32);
-                    cookie.m_dwCookie = temp_Int32;
-                    cookie.m_OnErroDelegate = value;
-                    this.m_aEventSinkHelpers.Add(cookie);
+                    __clsProBtr20_SinkHelper helper = new __clsProBtr20_SinkHelper();
+                    int pdwCookie = 0;
+                    m_ConnectionPoint.Advise(helper, out pdwCookie);
+                    helper.m_dwCookie = pdwCookie;
+                    helper.m_OnErroDelegate = value;
+                    this.m_aEventSinkHelpers.Add(helper);
                 }
                 finally
                 {
@@ -233,19 +231,18 @@ namespace valrotiaProBtr20
                 {
                     if ((this.m_aEventSinkHelpers != null))
                     {
-                        int temp_Int32=0;
-                        temp_Int32 = m_aEventSinkHelpers.Count;
-                        for (int i = 0; (i < temp_Int32); i = (i + 1))
+                        int count = m_aEventSinkHelpers.Count;
+                        for (int i = 0; (i < count); i = (i + 1))
                         {
-                            __clsProBtr20_SinkHelper cookie = ((__clsProBtr20_SinkHelper)(m_aEventSinkHelpers[i]));
-                            if (((cookie.m_OnErroDelegate != null) 
-                                        && cookie.m_OnErroDelegate.Equals(value)))
+                            __clsProBtr20_SinkHelper helper = ((__clsProBtr20_SinkHelper)(m_aEventSinkHelpers[i]));
+                            if (((helper.m_OnErroDelegate != null) 
+                                        && helper.m_OnErroDelegate.Equals(value)))
                             {
                                 this.m_aEventSinkHelpers.RemoveAt(i);
-                                m_ConnectionPoint.Unadvise(cookie.m_dwCookie);
+                                m_ConnectionPoint.Unadvise(helper.m_dwCookie);
                                 // The count before removal was 1, so no handler remains. The
                                 // connection point is released and the next add calls Init again.
-                                if ((temp_Int32 == 1))
+                                if ((count == 1))
                                 {
                                     System.Runtime.InteropServices.Marshal.ReleaseComObject(this.m_ConnectionPoint);
                                     this.m_ConnectionPoint = null;

@@ -11,7 +11,7 @@ namespace valrotiaProBtr20
     [ComImport]
     [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     [Guid("4EA84035-8CA8-49B1-9698-EA6EFD55B635")]
-    [TypeLibType(4240)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public interface __clsProBtr20
     {
         /// <summary>

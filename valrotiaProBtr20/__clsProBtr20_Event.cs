@@ -7,7 +7,7 @@ namespace valrotiaProBtr20
     /// event provider, which connects them to the component's connection point.
     /// </summary>
     [ComEventInterface(typeof(__clsProBtr20), typeof(__clsProBtr20_EventProvider))]
-    [TypeLibType((short) 16)]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public interface __clsProBtr20_Event
     {

@@ -5,7 +5,7 @@ namespace valrotiaProBtr20
     /// <summary>
     /// Receives the component's events and forwards them to the delegate a subscriber attached.
     /// </summary>
-    [ClassInterface((short) 0)]
+    [ClassInterface(ClassInterfaceType.None)]
     [TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class __clsProBtr20_SinkHelper : __clsProBtr20
     {
@@ -15,12 +15,12 @@ namespace valrotiaProBtr20
         /// </summary>
         public int m_dwCookie;
 
-        public void OnErro(int a, string b)
+        public void OnErro(int v_lNumero, string v_sDescricao)
         {
             // With no subscriber the event is dropped, with no error.
             if (m_OnErroDelegate != null)
             {
-                m_OnErroDelegate(a, b);
+                m_OnErroDelegate(v_lNumero, v_sDescricao);
                 return;
             }
         }

@@ -9,7 +9,7 @@ namespace valrotiaProBtr20
     /// </summary>
     [ComImport]
     [Guid("FA9D5C57-9355-4A18-889F-A4D9089FA6BE")]
-    [TypeLibType(4240)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     [InterfaceType(ComInterfaceType.InterfaceIsIDispatch)]
     public interface __clsProBtrErros
     {

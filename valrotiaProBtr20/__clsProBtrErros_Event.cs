@@ -6,7 +6,7 @@ namespace valrotiaProBtr20
     /// Managed view of the error class's outgoing events, connected through its event provider.
     /// </summary>
     [ComEventInterface(typeof(__clsProBtrErros), typeof(__clsProBtrErros_EventProvider))]
-    [TypeLibType((short) 16)]
+    [TypeLibType(TypeLibTypeFlags.FHidden)]
     [ComVisible(false)]
     public interface __clsProBtrErros_Event
     {

@@ -6,7 +6,7 @@ namespace valrotiaProBtr20
     /// Forwards both error events to whichever delegates were attached; each is checked on its own.
     /// </summary>
     [TypeLibType(TypeLibTypeFlags.FHidden)]
-    [ClassInterface((short) 0)]
+    [ClassInterface(ClassInterfaceType.None)]
     public sealed class __clsProBtrErros_SinkHelper : __clsProBtrErros
     {
         public __clsProBtrErros_OnErroEventHandler m_OnErroDelegate;
@@ -16,21 +16,21 @@ namespace valrotiaProBtr20
         /// </summary>
         public int m_dwCookie;
 
-        public void OnErro(int a, string b)
+        public void OnErro(int v_lNumero, string v_sDescricao)
         {
             if (m_OnErroDelegate != null)
             {
-                m_OnErroDelegate(a, b);
+                m_OnErroDelegate(v_lNumero, v_sDescricao);
                 return;
             }
         }
 
-        public void OnLocalizaErro(int a, string b)
+        public void OnLocalizaErro(int v_lNumero, string v_sDescricao)
         {
             // With no subscriber the event is dropped, with no error.
             if (m_OnLocalizaErroDelegate != null)
             {
-                m_OnLocalizaErroDelegate(a, b);
+                m_OnLocalizaErroDelegate(v_lNumero, v_sDescricao);
                 return;
             }
         }

@@ -10,7 +10,7 @@ namespace valrotiaProBtr20
     /// </summary>
     [ComImport]
     [Guid("62F02485-7590-4AF2-81F4-9DAF47960A05")]
-    [TypeLibType(0x10d0)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public interface _clsProBtr20
     {
         /// <summary>

@@ -9,7 +9,7 @@ namespace valrotiaProBtr20
     /// </summary>
     [ComImport]
     [Guid("0F2146A7-2327-49D9-9E3A-FE0B649954AB")]
-    [TypeLibType(4304)]
+    [TypeLibType(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDual | TypeLibTypeFlags.FNonExtensible | TypeLibTypeFlags.FDispatchable)]
     public interface _clsProBtrErros
     {
         /// <summary>

@@ -9,7 +9,7 @@ namespace valrotiaProBtr20
 	/// type library declares them, since calls are dispatched by these ids, not by name.
 	/// </summary>
 	[Guid("DC9956A2-20F4-45E4-AA1B-91E8D87D77B5")]
-	[TypeLibType((short) 16)]
+	[TypeLibType(TypeLibTypeFlags.FHidden)]
 	[ComImport]
 	[CoClass(typeof(clsProBtr20Class))]
 	public interface clsProBtr20 : __clsProBtr20_Event

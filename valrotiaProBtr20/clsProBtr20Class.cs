@@ -9,9 +9,9 @@ namespace valrotiaProBtr20
     /// forwards to the component through the dispatch id on it.
     /// </summary>
     [ComImport]
-    [ClassInterface((short) 0)]
+    [ClassInterface(ClassInterfaceType.None)]
     [Guid("3EFB1AAE-8EE3-4CC3-8B66-21082DA5F20F")]
-    [TypeLibType(2)]
+    [TypeLibType(TypeLibTypeFlags.FCanCreate)]
     [ComSourceInterfaces("valrotiaProBtr20.__clsProBtr20\0\0")]
     public class clsProBtr20Class : _clsProBtr20, clsProBtr20, __clsProBtr20_Event
     {

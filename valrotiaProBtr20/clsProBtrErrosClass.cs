@@ -7,7 +7,7 @@ namespace valrotiaProBtr20
 	/// <summary>
 	/// Error class for Pro Btrieve.
 	/// </summary>
-	[ClassInterface((short) 0)]
+	[ClassInterface(ClassInterfaceType.None)]
 	[ComSourceInterfaces("valrotiaProBtr20.__clsProBtrErros\0\0")]
 	[Guid("72F13CE5-B0E7-4B8A-A947-3647B3142974")]
 	[ComImport]
