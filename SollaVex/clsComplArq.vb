@@ -52,7 +52,7 @@ Public Class clsComplArq
     Private Function RetornarVersaoBtrieve() As String
         On Error GoTo TrataErro
 
-        RetornarVersaoBtrieve = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).VersaoBtrieve
+        RetornarVersaoBtrieve = Me.p_objProBtr20.VersaoBtrieve
 
         Exit Function
 
@@ -68,7 +68,7 @@ TrataErro:
     Private Function VerificarArquivoAberto() As Boolean
         On Error GoTo TrataErro
 
-        VerificarArquivoAberto = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).ArquivoAberto
+        VerificarArquivoAberto = Me.p_objProBtr20.ArquivoAberto
 
         Exit Function
 
@@ -81,11 +81,11 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Me.VerificarInstancia = True Then
-            RetornarQuantidadeSegmentos = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).get_QuantidadeSegmentos(v_bNumeroChave)
+            RetornarQuantidadeSegmentos = Me.p_objProBtr20.get_QuantidadeSegmentos(v_bNumeroChave)
             ' The value is read first and Erro.Numero is checked afterwards. A nonzero code after
             ' the read replaces whatever was read with 0.
-            If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero <> 0 Then
-                RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            If Me.p_objProBtr20.Erro.Numero <> 0 Then
+                RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
                 RetornarQuantidadeSegmentos = 0
             End If
         Else
@@ -106,9 +106,9 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Me.VerificarInstancia = True Then
-            RetornarTamanhoChave = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).TamanhoChave(v_bNumeroChave)
-            If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero <> 0 Then
-                RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            RetornarTamanhoChave = Me.p_objProBtr20.TamanhoChave(v_bNumeroChave)
+            If Me.p_objProBtr20.Erro.Numero <> 0 Then
+                RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
                 ' -1 fits both this Integer and the Short of the TamanhoChave property, so the
                 ' sentinel survives the narrowing there.
                 RetornarTamanhoChave = -1
@@ -129,9 +129,9 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Me.VerificarInstancia = True Then
-            RetornarQuantidadeChaves = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).QuantidadeChaves
-            If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero <> 0 Then
-                RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            RetornarQuantidadeChaves = Me.p_objProBtr20.QuantidadeChaves
+            If Me.p_objProBtr20.Erro.Numero <> 0 Then
+                RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
                 RetornarQuantidadeChaves = 0
             End If
         Else
@@ -150,9 +150,9 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Me.VerificarInstancia = True Then
-            RetornarQuantidadeDeRegistros = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).QuantidadeRegistros
-            If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero <> 0 Then
-                RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            RetornarQuantidadeDeRegistros = Me.p_objProBtr20.QuantidadeRegistros
+            If Me.p_objProBtr20.Erro.Numero <> 0 Then
+                RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
                 RetornarQuantidadeDeRegistros = -1
             End If
         Else
@@ -171,9 +171,9 @@ TrataErro:
         On Error GoTo TrataErro
 
         If Me.VerificarInstancia = True Then
-            RetornarTamanhoBuffer = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).TamanhoBuffer
-            If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero <> 0 Then
-                RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            RetornarTamanhoBuffer = Me.p_objProBtr20.TamanhoBuffer
+            If Me.p_objProBtr20.Erro.Numero <> 0 Then
+                RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
                 RetornarTamanhoBuffer = -1
             End If
         Else
@@ -230,10 +230,10 @@ TrataErro:
 
         ' There is no instance check. With no ProBtr20 set, this call throws a
         ' NullReferenceException, which the handler turns into OnErro.
-        If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).IniciarTransacao(v_enModoTransacao) = True Then
+        If Me.p_objProBtr20.IniciarTransacao(v_enModoTransacao) = True Then
             IniciarTransacao = True
         Else
-            RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
         End If
 
         Exit Function
@@ -248,7 +248,7 @@ TrataErro:
 
         ' Unlike IniciarTransacao and FinalizarTransacao, a False return from the component raises
         ' no OnErro here; only an exception does.
-        AbortarTransacao = CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).AbortarTransacao()
+        AbortarTransacao = Me.p_objProBtr20.AbortarTransacao()
 
         Exit Function
 
@@ -261,10 +261,10 @@ TrataErro:
         On Error GoTo TrataErro
         FinalizarTransacao = False
 
-        If CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).FinalizarTransacao() = True Then
+        If Me.p_objProBtr20.FinalizarTransacao() = True Then
             FinalizarTransacao = True
         Else
-            RaiseEvent OnErro(CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Numero, CType(Me.p_objProBtr20, valrotiaProBtr20.clsProBtr20).Erro.Descricao)
+            RaiseEvent OnErro(Me.p_objProBtr20.Erro.Numero, Me.p_objProBtr20.Erro.Descricao)
         End If
 
         Exit Function
