@@ -21,14 +21,14 @@ Public Class cNCriptoSimetrica
         Dim l_iTamChave As Integer = v_sChave.Length
         Dim l_iTamEntrada As Integer = v_sEntrada.Length
 
-        Dim l_sString As New List(Of String)
+        Dim l_asCaracteres As New List(Of String)
         For l_iPos = 1 To l_iTamEntrada
-            l_sString.Add(Chr(Asc(Mid(v_sEntrada, l_iPos, 1)) Xor
+            l_asCaracteres.Add(Chr(Asc(Mid(v_sEntrada, l_iPos, 1)) Xor
                                Asc(Mid(v_sChave, (((l_iPos - 1) * 3 + 17) Mod l_iTamChave) + 1, 1))))
         Next
 
         Dim l_sStringRetorno As String
-        l_sStringRetorno = String.Join("", l_sString.ToArray)
+        l_sStringRetorno = String.Join("", l_asCaracteres.ToArray)
 
         If v_blBase64 Then
             Return EncodeBase64(l_sStringRetorno)
@@ -61,16 +61,13 @@ Public Class cNCriptoSimetrica
         Dim l_iTamChave As Integer = v_sChave.Length
         Dim l_iTamEntrada As Integer = v_sEntrada.Length
 
-        Dim l_sString As New List(Of String)
+        Dim l_asCaracteres As New List(Of String)
         For l_iPos = 1 To l_iTamEntrada
-            l_sString.Add(Chr(Asc(Mid(v_sEntrada, l_iPos, 1)) Xor
+            l_asCaracteres.Add(Chr(Asc(Mid(v_sEntrada, l_iPos, 1)) Xor
                                Asc(Mid(v_sChave, (((l_iPos - 1) * 3 + 17) Mod l_iTamChave) + 1, 1))))
         Next
 
-        Dim l_sStringRetorno As String
-        l_sStringRetorno = String.Join("", l_sString.ToArray)
-
-        Return l_sStringRetorno
+        Return String.Join("", l_asCaracteres.ToArray)
 
     End Function
 
@@ -82,8 +79,7 @@ Public Class cNCriptoSimetrica
     ''' <remarks></remarks>
     Private Shared Function EncodeBase64(ByVal v_sEntrada As String) As String
         Dim bytes As Byte() = System.Text.Encoding.Default.GetBytes(v_sEntrada)
-        Dim l_sString As String = Convert.ToBase64String(bytes)
-        Return l_sString
+        Return Convert.ToBase64String(bytes)
     End Function
 
     ''' <summary>
@@ -94,10 +90,7 @@ Public Class cNCriptoSimetrica
     ''' <remarks></remarks>
     Private Shared Function DecodeBase64(ByVal v_sEntrada As String) As String
         Dim encodedDataAsBytes As Byte() = System.Convert.FromBase64String(v_sEntrada)
-
-        Dim l_sString As String
-        l_sString = System.Text.Encoding.Default.GetString(encodedDataAsBytes)
-        Return l_sString
+        Return System.Text.Encoding.Default.GetString(encodedDataAsBytes)
     End Function
 
 End Class

@@ -458,13 +458,13 @@ Trata_Erro:
 
         VerificarCampoValor_Parte1 = False
 
-        Dim v_eId As clsEGapConf.GapConfIdentificacaoEnum
+        Dim eId As clsEGapConf.GapConfIdentificacaoEnum
 
-        v_eId = Val(Id) 'Converte o valor do Campo Id para um dos valores da Enum
+        eId = Val(Id) 'Converte o valor do Campo Id para um dos valores da Enum
 
         ' Ids without a case here, such as servers, users and passwords, are stored without any
         ' check on their value.
-        Select Case v_eId
+        Select Case eId
 
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpTransferenciaTipo
 
@@ -578,11 +578,11 @@ Trata_Erro:
 
         VerificarCampoValor_Parte2 = False
 
-        Dim v_eId As clsEGapConf.GapConfIdentificacaoEnum
+        Dim eId As clsEGapConf.GapConfIdentificacaoEnum
 
-        v_eId = Val(Id) 'Converte o valor do Campo Id para um dos valores da Enum
+        eId = Val(Id) 'Converte o valor do Campo Id para um dos valores da Enum
 
-        Select Case v_eId
+        Select Case eId
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksPorta
 
                 If Not IsNumeric(Valor) Then
@@ -610,8 +610,6 @@ Trata_Erro:
 
         On Error GoTo Trata_Erro
 
-        Dim v_blRetorno As Boolean
-
         Gravar = False
 
         LimparVariaveisErro()
@@ -629,15 +627,13 @@ Trata_Erro:
         ' p_blIncluindoRegistro is true only after AdicionarNovo with no read since.
         If p_blIncluindoRegistro Then
 
-            v_blRetorno = p_objProBtr20.Inserir()
+            Gravar = p_objProBtr20.Inserir()
 
         Else
 
-            v_blRetorno = p_objProBtr20.Alterar()
+            Gravar = p_objProBtr20.Alterar()
 
         End If
-
-        Gravar = v_blRetorno
 
         Exit Function
 
@@ -854,11 +850,11 @@ Trata_Erro:
         End Set
     End Property
 
-    Public Property ConexaoFtpSocksVersao() As clsEGapConf.GapConfConexaoSoapSocksVersaoEnum
+    Public Property ConexaoFtpSocksVersao() As clsEGapConf.GapConfConexaoFtpSocksVersaoEnum
         Get
             ConexaoFtpSocksVersao = p_eConexaoFtpSocksVersao
         End Get
-        Set(ByVal Value As clsEGapConf.GapConfConexaoSoapSocksVersaoEnum)
+        Set(ByVal Value As clsEGapConf.GapConfConexaoFtpSocksVersaoEnum)
             p_eConexaoFtpSocksVersao = Value
         End Set
     End Property
@@ -1202,7 +1198,7 @@ Trata_Erro:
 
     Private Function PreencherPropriedade(ByVal v_sId As String, ByVal v_sValor As String) As Boolean
 
-        Dim v_sValorDescriptografado As String = ""
+        Dim sValorDescriptografado As String = ""
 
         On Error GoTo Trata_Erro
 
@@ -1226,13 +1222,13 @@ Trata_Erro:
 
                 ' Passwords are stored encrypted and decrypted only here. If decryption fails, the
                 ' method returns False and the property keeps its previous value.
-                If Not DescriptografarValor(v_sValor, v_sValorDescriptografado) Then
+                If Not DescriptografarValor(v_sValor, sValorDescriptografado) Then
 
                     Exit Function
 
                 End If
 
-                p_sConexaoFtpProxySenha = v_sValorDescriptografado
+                p_sConexaoFtpProxySenha = sValorDescriptografado
 
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpProxyMetodo : p_bConexaoFtpProxyMetodo = CByte(v_sValor)
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksAtivo : p_blConexaoFtpSocksAtivo = CBool(v_sValor)
@@ -1242,13 +1238,13 @@ Trata_Erro:
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksUsuario : p_sConexaoFtpSocksUsuario = (v_sValor)
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksSenha
 
-                If Not DescriptografarValor(v_sValor, v_sValorDescriptografado) Then
+                If Not DescriptografarValor(v_sValor, sValorDescriptografado) Then
 
                     Exit Function
 
                 End If
 
-                p_sConexaoFtpSocksSenha = v_sValorDescriptografado
+                p_sConexaoFtpSocksSenha = sValorDescriptografado
 
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxyAtivo : p_blConexaoSoapProxyAtivo = CBool(v_sValor)
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxyServidor : p_sConexaoSoapProxyServidor = (v_sValor)
@@ -1256,13 +1252,13 @@ Trata_Erro:
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxyUsuario : p_sConexaoSoapProxyUsuario = (v_sValor)
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxySenha
 
-                If Not DescriptografarValor(v_sValor, v_sValorDescriptografado) Then
+                If Not DescriptografarValor(v_sValor, sValorDescriptografado) Then
 
                     Exit Function
 
                 End If
 
-                p_sConexaoSoapProxySenha = v_sValorDescriptografado
+                p_sConexaoSoapProxySenha = sValorDescriptografado
 
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksAtivo : p_blConexaoSoapSocksAtivo = CBool(v_sValor)
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksVersao : p_eConexaoSoapSocksVersao = CShort(v_sValor)
@@ -1271,13 +1267,13 @@ Trata_Erro:
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksUsuario : p_sConexaoSoapSocksUsuario = (v_sValor)
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksSenha
 
-                If Not DescriptografarValor(v_sValor, v_sValorDescriptografado) Then
+                If Not DescriptografarValor(v_sValor, sValorDescriptografado) Then
 
                     Exit Function
 
                 End If
 
-                p_sConexaoSoapSocksSenha = v_sValorDescriptografado
+                p_sConexaoSoapSocksSenha = sValorDescriptografado
 
         End Select
 
@@ -1562,7 +1558,7 @@ Trata_Erro:
     End Function
     Private Function GravarConfiguracao(ByVal v_eId As clsEGapConf.GapConfIdentificacaoEnum, ByVal v_sValor As String, Optional ByVal v_blCriptografar As Boolean = False) As Boolean
 
-        Dim v_sCriptoValor As String = ""
+        Dim sCriptoValor As String = ""
 
         On Error GoTo Trata_Erro
 
@@ -1572,13 +1568,13 @@ Trata_Erro:
         ' its 254-character limit applies to that text, not to the plain password.
         If v_blCriptografar Then
 
-            If Not CriptografarValor(v_sValor, v_sCriptoValor) Then
+            If Not CriptografarValor(v_sValor, sCriptoValor) Then
 
                 Exit Function
 
             End If
 
-            v_sValor = v_sCriptoValor
+            v_sValor = sCriptoValor
 
         End If
 

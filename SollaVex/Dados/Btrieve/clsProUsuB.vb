@@ -1080,7 +1080,7 @@ VerificarCamposDiversos_Erro:
     ''' </summary>
     Private Function VerificarCamposEstacaoRemota0a4() As Boolean
 
-        On Error GoTo VerificarCamposEstacaoPermitida0a4_Erro
+        On Error GoTo VerificarCamposEstacaoRemota0a4_Erro
 
         Dim iIndice As Byte
 
@@ -1142,7 +1142,7 @@ VerificarCamposDiversos_Erro:
 
         Exit Function
 
-VerificarCamposEstacaoPermitida0a4_Erro:
+VerificarCamposEstacaoRemota0a4_Erro:
         Call ConfigurarErro(Err.Number, Err.Description)
     End Function
 
@@ -1152,7 +1152,7 @@ VerificarCamposEstacaoPermitida0a4_Erro:
     ''' </summary>
     Private Function VerificarCamposEstacaoRemota5a9() As Boolean
 
-        On Error GoTo VerificarCamposEstacaoPermitida5a9_Erro
+        On Error GoTo VerificarCamposEstacaoRemota5a9_Erro
 
         Dim iIndice As Byte
 
@@ -1212,7 +1212,7 @@ VerificarCamposEstacaoPermitida0a4_Erro:
 
         Exit Function
 
-VerificarCamposEstacaoPermitida5a9_Erro:
+VerificarCamposEstacaoRemota5a9_Erro:
         Call ConfigurarErro(Err.Number, Err.Description)
     End Function
 
@@ -1366,7 +1366,6 @@ VerificarCamposEstacaoPermitida5a9_Erro:
 
         On Error GoTo Gravar_Erro
 
-        Dim bRetorno As Boolean
         Gravar = False
 
         'Prepara para tratamento de erro
@@ -1381,12 +1380,10 @@ VerificarCamposEstacaoPermitida5a9_Erro:
         ' record or updates the last record read. The flag is not reset here, so the mode holds
         ' until the next AdicionarNovo or Ler.
         If p_blIncluindoRegistro = True Then
-            bRetorno = p_objProBtr20.Inserir
+            Gravar = p_objProBtr20.Inserir
         Else
-            bRetorno = p_objProBtr20.Alterar
+            Gravar = p_objProBtr20.Alterar
         End If
-
-        Gravar = bRetorno
 
         Exit Function
 
