@@ -58,11 +58,11 @@ Namespace Dados
         End Function
 
         Private Sub SerializarCriptografado(Of T As IPDadosXml)(ByVal v_oPDados As T)
-            Dim f_oXmlSerializer As New XmlSerializer(GetType(T))
+            Dim oXmlSerializer As New XmlSerializer(GetType(T))
             Try
-                Using v_oFStream As New FileStream(Me.Arquivo, FileMode.Create)
-                    Using v_oCStream As New CryptoStream(v_oFStream, CriarAlgoritmo(CriptografiaAcaoEnum.Criptografar), CryptoStreamMode.Write)
-                        f_oXmlSerializer.Serialize(v_oCStream, v_oPDados)
+                Using oFStream As New FileStream(Me.Arquivo, FileMode.Create)
+                    Using oCStream As New CryptoStream(oFStream, CriarAlgoritmo(CriptografiaAcaoEnum.Criptografar), CryptoStreamMode.Write)
+                        oXmlSerializer.Serialize(oCStream, v_oPDados)
                     End Using
                 End Using
             Catch ex As UnauthorizedAccessException
@@ -71,29 +71,29 @@ Namespace Dados
         End Sub
 
         Private Function DeserializarDescriptografando(Of T As IPDadosXml)() As T
-            Dim f_oXmlSerializer As New XmlSerializer(GetType(T))
-            Using v_oFStream As New FileStream(Arquivo, FileMode.Open)
-                Using v_oCStream As New CryptoStream(v_oFStream, CriarAlgoritmo(CriptografiaAcaoEnum.Descriptografar), CryptoStreamMode.Read)
-                    Return f_oXmlSerializer.Deserialize(v_oCStream)
+            Dim oXmlSerializer As New XmlSerializer(GetType(T))
+            Using oFStream As New FileStream(Arquivo, FileMode.Open)
+                Using oCStream As New CryptoStream(oFStream, CriarAlgoritmo(CriptografiaAcaoEnum.Descriptografar), CryptoStreamMode.Read)
+                    Return oXmlSerializer.Deserialize(oCStream)
                 End Using
             End Using
         End Function
 
         Private Function CriarAlgoritmo(ByVal v_eAcao As CriptografiaAcaoEnum) As ICryptoTransform
 
-            Using v_oAlgorit As SymmetricAlgorithm = New DESCryptoServiceProvider
+            Using oAlgoritmo As SymmetricAlgorithm = New DESCryptoServiceProvider
 
                 'Configurações do algoritmo
-                v_oAlgorit.KeySize = 64 'em bits
-                v_oAlgorit.Mode = CipherMode.CBC
-                v_oAlgorit.BlockSize = 64
-                v_oAlgorit.Padding = PaddingMode.PKCS7
+                oAlgoritmo.KeySize = 64 'em bits
+                oAlgoritmo.Mode = CipherMode.CBC
+                oAlgoritmo.BlockSize = 64
+                oAlgoritmo.Padding = PaddingMode.PKCS7
 
                 Select Case v_eAcao
                     Case CriptografiaAcaoEnum.Criptografar
-                        Return v_oAlgorit.CreateEncryptor(Encoding.ASCII.GetBytes(p_sCRIPTO_CHAVE.Substring(0, v_oAlgorit.KeySize / 8)), Encoding.ASCII.GetBytes(p_sCRIPTO_VETOR_INICIALIZACAO.Substring(0, v_oAlgorit.KeySize / 8)))
+                        Return oAlgoritmo.CreateEncryptor(Encoding.ASCII.GetBytes(p_sCRIPTO_CHAVE.Substring(0, oAlgoritmo.KeySize / 8)), Encoding.ASCII.GetBytes(p_sCRIPTO_VETOR_INICIALIZACAO.Substring(0, oAlgoritmo.KeySize / 8)))
                     Case CriptografiaAcaoEnum.Descriptografar
-                        Return v_oAlgorit.CreateDecryptor(Encoding.ASCII.GetBytes(p_sCRIPTO_CHAVE.Substring(0, v_oAlgorit.KeySize / 8)), Encoding.ASCII.GetBytes(p_sCRIPTO_VETOR_INICIALIZACAO.Substring(0, v_oAlgorit.KeySize / 8)))
+                        Return oAlgoritmo.CreateDecryptor(Encoding.ASCII.GetBytes(p_sCRIPTO_CHAVE.Substring(0, oAlgoritmo.KeySize / 8)), Encoding.ASCII.GetBytes(p_sCRIPTO_VETOR_INICIALIZACAO.Substring(0, oAlgoritmo.KeySize / 8)))
                     Case Else
                         Throw New Exception("Ação de criptografia inválida.")
                 End Select

@@ -137,14 +137,14 @@ Namespace Dados
     Public Class cDLicParamXml
         Inherits cDArquivoXml
 
-        Private Shared p_oPLicParamXml As cDLicParamXml
+        Private Shared p_oDLicParamXml As cDLicParamXml
 
         Public Shared Function ObterInstancia(Optional ByVal v_sDiretorio As String = Nothing) As cDLicParamXml
-            If p_oPLicParamXml Is Nothing Then
-                p_oPLicParamXml = New cDLicParamXml
+            If p_oDLicParamXml Is Nothing Then
+                p_oDLicParamXml = New cDLicParamXml
             End If
-            p_oPLicParamXml.DefinirDiretorio(v_sDiretorio)
-            Return p_oPLicParamXml
+            p_oDLicParamXml.DefinirDiretorio(v_sDiretorio)
+            Return p_oDLicParamXml
         End Function
 
         Private Sub New()

@@ -21,14 +21,14 @@ Namespace Dados
     Public Class cDLicServidorXml
         Inherits cDArquivoXml
 
-        Private Shared p_oPLicServidorXml As cDLicServidorXml
+        Private Shared p_oDLicServidorXml As cDLicServidorXml
 
         Public Shared Function ObterInstancia(Optional ByVal v_sDiretorio As String = Nothing) As cDLicServidorXml
-            If p_oPLicServidorXml Is Nothing Then
-                p_oPLicServidorXml = New cDLicServidorXml
+            If p_oDLicServidorXml Is Nothing Then
+                p_oDLicServidorXml = New cDLicServidorXml
             End If
-            p_oPLicServidorXml.DefinirDiretorio(v_sDiretorio)
-            Return p_oPLicServidorXml
+            p_oDLicServidorXml.DefinirDiretorio(v_sDiretorio)
+            Return p_oDLicServidorXml
         End Function
 
         Private Sub New()

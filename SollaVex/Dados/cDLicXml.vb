@@ -32,8 +32,8 @@ Namespace Dados
             Me.SubChave = String.Empty
         End Sub
 
-        Public Sub New(ByVal v_sChave As String)
-            Me.SubChave = v_sChave
+        Public Sub New(ByVal v_sSubChave As String)
+            Me.SubChave = v_sSubChave
         End Sub
 
 
@@ -42,14 +42,14 @@ Namespace Dados
     Public Class cDLicXml
         Inherits cDArquivoXml
 
-        Private Shared p_oPLicXml As cDLicXml
+        Private Shared p_oDLicXml As cDLicXml
 
         Public Shared Function ObterInstancia(Optional ByVal v_sDiretorio As String = Nothing) As cDLicXml
-            If p_oPLicXml Is Nothing Then
-                p_oPLicXml = New cDLicXml
+            If p_oDLicXml Is Nothing Then
+                p_oDLicXml = New cDLicXml
             End If
-            p_oPLicXml.DefinirDiretorio(v_sDiretorio)
-            Return p_oPLicXml
+            p_oDLicXml.DefinirDiretorio(v_sDiretorio)
+            Return p_oDLicXml
         End Function
 
         Private Sub New()
