@@ -11,7 +11,6 @@ namespace fenraRel
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class __clsProUtilHora_SinkHelper : __clsProUtilHora
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             // The null check lets an error arrive before any handler is attached, or after the
@@ -37,7 +36,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilHora_OnErroEventHandler m_OnErroDelegate;
         /// <summary>
         /// Cookie identifying this sink's advise on the source's connection point; the same value
@@ -50,7 +48,6 @@ namespace fenraRel
     [TypeLibType(TypeLibTypeFlags.FHidden), ClassInterface(ClassInterfaceType.None)]
     public sealed class __clsProUtilArquivos_SinkHelper : __clsProUtilArquivos
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             // All of the helpers below repeat this pattern exactly; only the event interface and
@@ -68,7 +65,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilArquivos_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }
@@ -77,7 +73,6 @@ namespace fenraRel
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class __clsProUtilData_SinkHelper : __clsProUtilData
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             if (m_OnErroDelegate != null)
@@ -93,7 +88,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilData_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }
@@ -102,7 +96,6 @@ namespace fenraRel
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class __clsProUtilPervasive_SinkHelper : __clsProUtilPervasive
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             if (m_OnErroDelegate != null)
@@ -118,7 +111,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilPervasive_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }
@@ -127,7 +119,6 @@ namespace fenraRel
     [TypeLibType(TypeLibTypeFlags.FHidden), ClassInterface(ClassInterfaceType.None)]
     public sealed class __clsProUtilImpressoras_SinkHelper : __clsProUtilImpressoras
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             if (m_OnErroDelegate != null)
@@ -143,7 +134,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilImpressoras_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }
@@ -152,7 +142,6 @@ namespace fenraRel
     [TypeLibType(TypeLibTypeFlags.FHidden), ClassInterface(ClassInterfaceType.None)]
     public sealed class __clsProUtilRegistroWin_SinkHelper : __clsProUtilRegistroWin
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             if (m_OnErroDelegate != null)
@@ -168,7 +157,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilRegistroWin_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }
@@ -177,7 +165,6 @@ namespace fenraRel
     [TypeLibType(TypeLibTypeFlags.FHidden), ClassInterface(ClassInterfaceType.None)]
     public sealed class __clsProUtilTerService_SinkHelper : __clsProUtilTerService
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             if (m_OnErroDelegate != null)
@@ -193,7 +180,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilTerService_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }
@@ -202,7 +188,6 @@ namespace fenraRel
     [ClassInterface(ClassInterfaceType.None), TypeLibType(TypeLibTypeFlags.FHidden)]
     public sealed class __clsProUtilInscEst_SinkHelper : __clsProUtilInscEst
     {
-        // Methods
         public void OnErro(int lErro, string sMensagem)
         {
             if (m_OnErroDelegate != null)
@@ -218,7 +203,6 @@ namespace fenraRel
         }
 
 
-        // Fields
         public __clsProUtilInscEst_OnErroEventHandler m_OnErroDelegate;
         public int m_dwCookie;
     }

@@ -1,7 +1,8 @@
 // Stand-in for the Btrieve record manager behind the COM class valrotiaProBtr20.clsProBtr20Class,
 // which can be neither installed nor created here. It is compiled in place of
-// valrotiaProBtr20/clsProBtr20Class.cs where the build is not on Windows, and keeps the records in a file of
-// its own: a header line, then the records one after another, one byte per character (Latin-1).
+// valrotiaProBtr20/clsProBtr20Class.cs where the build is not on Windows, and keeps the records
+// in a file of its own: a header line, then the records one after another, one byte per
+// character (Latin-1).
 // Status numbers follow Btrieve where the callers rely on them.
 using System;
 using System.Collections.Generic;
