@@ -344,7 +344,7 @@ Trata_Erro:
 
             ' Chr(0) padding from the file becomes spaces, so Trim and the Id checks see blanks
             ' rather than null characters.
-            p_sBuffer = Replace(p_objProBtr20.Buffer, Chr(0), " ")
+            p_sBuffer = Replace(p_objProBtr20.Buffer, vbNullChar, " ")
 
             Ler = True
 
@@ -1166,7 +1166,7 @@ Trata_Erro:
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpProxySenha : vObj = ""
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpProxyMetodo : vObj = 3
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksAtivo : vObj = False
-            Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksVersao : vObj = 4
+            Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksVersao : vObj = clsEGapConf.GapConfConexaoFtpSocksVersaoEnum.enGAPCONFFSCKSVER_Socks4
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksServidor : vObj = ""
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksPorta : vObj = 8080
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoFtpSocksUsuario : vObj = ""
@@ -1178,7 +1178,7 @@ Trata_Erro:
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxyUsuario : vObj = ""
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapProxySenha : vObj = ""
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksAtivo : vObj = False
-            Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksVersao : vObj = 4
+            Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksVersao : vObj = clsEGapConf.GapConfConexaoSoapSocksVersaoEnum.enGAPCONFSSCKSVER_Socks4
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksServidor : vObj = ""
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksPorta : vObj = 8080
             Case clsEGapConf.GapConfIdentificacaoEnum.enGAPCONFID_ConexaoSoapSocksUsuario : vObj = ""
