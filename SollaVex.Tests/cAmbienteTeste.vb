@@ -76,6 +76,25 @@ Public Class cAmbienteTeste
         Return Executar(CLIENTE_CODIGO, cWseLicServicosSeguranca.GerarAutenticacaoCodigoEntrada(), v_sProcesso, v_asArgumentos)
     End Function
 
+    ''' <summary>
+    ''' Waits for the automations' call to AtivarLicencaOnLine, logged after the first v_iEventos
+    ''' entries, and then for their run to end: Mono's ServiceHost.Close does not wait for a call in
+    ''' flight.
+    ''' </summary>
+    Public Shared Function AguardarAtivacaoAutomatica(ByVal v_oAutomacoes As cAutomacoes, ByVal v_iEventos As Integer) As EventLogEntry
+        Dim oRecusa As EventLogEntry = Nothing
+        For i As Integer = 1 To 100
+            Thread.Sleep(200)
+            oRecusa = EventosLog().Skip(v_iEventos).FirstOrDefault(Function(e) e.Message.Contains("AtivarLicencaOnLine"))
+            If oRecusa IsNot Nothing Then Exit For
+        Next
+        Dim oExecutando As Reflection.FieldInfo = GetType(cAutomacoes).GetField("p_blExecutando", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Do While CBool(oExecutando.GetValue(v_oAutomacoes))
+            Thread.Sleep(50)
+        Loop
+        Return oRecusa
+    End Function
+
     Public Shared Function EventosLog() As EventLogEntry()
         Using oLog As New EventLog(LOG_NOME)
             Return oLog.Entries.Cast(Of EventLogEntry).ToArray

@@ -69,14 +69,9 @@ Public Class cWseLicServicosTestes
     Public Sub Automacoes_TentamAtivarOServidorNaoLicenciadoPeloServico()
         Dim iEventos As Integer = cAmbienteTeste.EventosLog().Length
         Dim oAutomacoes As New cAutomacoes
-        Dim oRecusa As EventLogEntry = Nothing
 
         oAutomacoes.Iniciar()
-        For i As Integer = 1 To 100
-            Threading.Thread.Sleep(200)
-            oRecusa = cAmbienteTeste.EventosLog().Skip(iEventos).FirstOrDefault(Function(e) e.Message.Contains("AtivarLicencaOnLine"))
-            If oRecusa IsNot Nothing Then Exit For
-        Next
+        Dim oRecusa As EventLogEntry = cAmbienteTeste.AguardarAtivacaoAutomatica(oAutomacoes, iEventos)
         oAutomacoes.Parar()
 
         Assert.NotNull(oRecusa)
@@ -113,6 +108,7 @@ Public Class cLicServicoWindowsTestes
         Dim oServico As New cLicServicoWindows
 
         Chamar(oServico, "OnStart", New Object() {New String() {}})
+        cAmbienteTeste.AguardarAtivacaoAutomatica(GetType(cLicServicoWindows).GetField("p_oNAutomacoes", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oServico), iEventos)
         Assert.True(Responde())
         Assert.Contains(cAmbienteTeste.EventosLog().Skip(iEventos), Function(e) e.Message.StartsWith("Parâmetro 'Servidor' atualizado automaticamente para: " & Environment.MachineName.ToUpper))
         Chamar(oServico, "OnPause")
