@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.ServiceModel
 Imports System.Threading
 
@@ -34,11 +35,38 @@ Public Class cAmbienteTeste
             oThread.IsBackground = True
             oThread.Start()
             p_blPreparado = True
+            AddHandler AppDomain.CurrentDomain.DomainUnload, AddressOf BloquearAgendadorDeTimers
         End If
 
         If v_blComCliente Then
             GravarCliente(CLIENTE_CODIGO & ".111111.22222222.3333")
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono's timer scheduler, aborted inside a sort of its timers as the tests' domain unloads,
+    ''' fails and hangs the runner on exit. A thread holds the scheduler's lock through the unload's
+    ''' aborts, in a Finally that they wait for, so that the scheduler is aborted while it waits.
+    ''' </summary>
+    Private Shared Sub BloquearAgendadorDeTimers(ByVal sender As Object, ByVal e As EventArgs)
+        Dim oAgendador As Object = GetType(Timer).GetNestedType("Scheduler", BindingFlags.NonPublic)?.GetField("instance", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        If oAgendador Is Nothing Then Return
+        Dim oBloqueado As New ManualResetEvent(False)
+        Dim oThread As New Thread(Sub()
+                                      Try
+                                      Finally
+                                          Monitor.Enter(oAgendador)
+                                          oBloqueado.Set()
+                                          Dim oEspera As Stopwatch = Stopwatch.StartNew()
+                                          Do While oEspera.ElapsedMilliseconds < 1000
+                                              Thread.Sleep(50)
+                                          Loop
+                                          Monitor.Exit(oAgendador)
+                                      End Try
+                                  End Sub)
+        oThread.IsBackground = True
+        oThread.Start()
+        oBloqueado.WaitOne()
     End Sub
 
     Public Shared Sub GravarCliente(ByVal v_sSerieNumero As String)
