@@ -69,13 +69,22 @@ Public Class cAmbienteTeste
         oBloqueado.WaitOne()
     End Sub
 
+    ''' <summary>
+    ''' Creates and opens PROUSUB.BTR in the products' folder, with a new PROGESTAO record of the
+    ''' given serial number not yet written.
+    ''' </summary>
+    Public Shared Function AbrirProUsuB(ByVal v_sSerieNumero As String) As Dados.Btrieve.clsProUsuB
+        Dim oProUsuB As New Dados.Btrieve.clsProUsuB
+        oProUsuB.Diretorio = Dados.cDDiretorios.ObterDirP
+        Assert.True(oProUsuB.Criar() AndAlso oProUsuB.Abrir(), oProUsuB.ErroDescricao)
+        oProUsuB.AdicionarNovo()
+        oProUsuB.SiglaAplicativo = "PROGESTAO"
+        oProUsuB.SerieNumero = v_sSerieNumero
+        Return oProUsuB
+    End Function
+
     Public Shared Sub GravarCliente(ByVal v_sSerieNumero As String)
-        Using oProUsuB As New Dados.Btrieve.clsProUsuB
-            oProUsuB.Diretorio = Dados.cDDiretorios.ObterDirP
-            Assert.True(oProUsuB.Criar() AndAlso oProUsuB.Abrir(), oProUsuB.ErroDescricao)
-            oProUsuB.AdicionarNovo()
-            oProUsuB.SiglaAplicativo = "PROGESTAO"
-            oProUsuB.SerieNumero = v_sSerieNumero
+        Using oProUsuB As Dados.Btrieve.clsProUsuB = AbrirProUsuB(v_sSerieNumero)
             Assert.True(oProUsuB.Gravar(), oProUsuB.ErroDescricao)
         End Using
     End Sub
@@ -116,7 +125,7 @@ Public Class cAmbienteTeste
             oRecusa = EventosLog().Skip(v_iEventos).FirstOrDefault(Function(e) e.Message.Contains("AtivarLicencaOnLine"))
             If oRecusa IsNot Nothing Then Exit For
         Next
-        Dim oExecutando As Reflection.FieldInfo = GetType(cAutomacoes).GetField("p_blExecutando", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim oExecutando As FieldInfo = GetType(cAutomacoes).GetField("p_blExecutando", BindingFlags.NonPublic Or BindingFlags.Instance)
         Do While CBool(oExecutando.GetValue(v_oAutomacoes))
             Thread.Sleep(50)
         Loop

@@ -13,19 +13,9 @@ Public Class cDadosTestes
         cAmbienteTeste.Preparar(v_blComCliente:=False)
     End Sub
 
-    Private Shared Function AbrirProUsuB() As clsProUsuB
-        Dim oProUsuB As New clsProUsuB
-        oProUsuB.Diretorio = cDDiretorios.ObterDirP
-        Assert.True(oProUsuB.Criar() AndAlso oProUsuB.Abrir(), oProUsuB.ErroDescricao)
-        oProUsuB.AdicionarNovo()
-        oProUsuB.SiglaAplicativo = "PROGESTAO"
-        oProUsuB.SerieNumero = "123456.111111.22222222.3333"
-        Return oProUsuB
-    End Function
-
     <Fact>
     Public Sub ProUsuB_GravaLeEExcluiORegistroPelaChave()
-        Using oProUsuB As clsProUsuB = AbrirProUsuB()
+        Using oProUsuB As clsProUsuB = cAmbienteTeste.AbrirProUsuB("123456.111111.22222222.3333")
             oProUsuB.DataCancelamento(3) = "20301231"
             Assert.True(oProUsuB.Gravar(), oProUsuB.ErroDescricao)
 
@@ -42,7 +32,7 @@ Public Class cDadosTestes
 
     <Fact>
     Public Sub ProUsuB_RecusaSerieNumeroEDataCancelamentoInvalidos()
-        Using oProUsuB As clsProUsuB = AbrirProUsuB()
+        Using oProUsuB As clsProUsuB = cAmbienteTeste.AbrirProUsuB("123456.111111.22222222.3333")
             oProUsuB.SerieNumero = "123456-111111-22222222-3333"
             Assert.False(oProUsuB.Gravar())
             Assert.Equal(100952, oProUsuB.ErroNumero)
@@ -59,9 +49,7 @@ Public Class cDadosTestes
         Dim ex As Exceptions.cBelvevikVb6Exception = Assert.Throws(Of Exceptions.cBelvevikVb6Exception)(Function() cDClienteInfo.ObterCodigo())
         Assert.Equal(100948, ex.Numero)
 
-        Using oProUsuB As clsProUsuB = AbrirProUsuB()
-            Assert.True(oProUsuB.Gravar(), oProUsuB.ErroDescricao)
-        End Using
+        cAmbienteTeste.GravarCliente("123456.111111.22222222.3333")
         Assert.Equal("123456", cDClienteInfo.ObterCodigo())
     End Sub
 
